@@ -66,7 +66,7 @@ Public Class WebSamp0507a
         End If
         If chkSalesDate.Checked Then
             strSQL &= " AND T.SalesDate " & cboSalesDate.SelectedValue.Trim & " TO_DATE(:pSalesDate,'YYYYMMDD') "
-            lstParam.Add(Format(txtSalesDate.Text.Trim, "YYYYMMDD"))
+            lstParam.Add(Format(CDate(txtSalesDate.Text.Trim), "yyyyMMdd"))
         End If
 
         If strSQL.Length > 0 Then
@@ -75,7 +75,7 @@ Public Class WebSamp0507a
 
         'SQL文の作成とセッション変数への設定
         strSQL = "SELECT T.ISBN,T.Title AS 書名,T.Authors AS 著者," & _
-                 "T.Translators AS 翻訳,T.Supervisors AS 監修,TO_CHAR(T.SaleDate,'YYYY/MM/DD') AS 発行日," & _
+                 "T.Translators AS 翻訳,T.Supervisors AS 監修,TO_CHAR(T.SalesDate,'YYYY/MM/DD') AS 発行日," & _
                  "T.Price AS 価格,T.Pages AS 頁数 " & _
                  "FROM Titles T " & strSQL & _
                  "ORDER BY T.ISBN"
