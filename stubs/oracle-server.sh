@@ -2,11 +2,14 @@
 # Stand-in for the Oracle server: starts Debian's PostgreSQL 15 as this project needs it (safe to run twice).
 # A cluster in .pgdata/ (git-ignored) on 127.0.0.1, port $PGPORT (default 5432), with password logons;
 # the role scott and the database dotnet.magazine that the parts log on to, and the schemas the parts ship.
+# `oracle-server.sh stop` stops it.
 set -e
 root=$(cd "$(dirname "$0")/.." && pwd)
-data=$root/.pgdata
 port=${PGPORT:-5432}
 as_postgres() { runuser -u postgres -- "$@"; }
+data=$root/.pgdata
+as_postgres test -x "$root" || data=/tmp/oracle-stand-in-pgdata
+if [ "$1" = stop ]; then exec runuser -u postgres -- pg_ctl -D "$data" -m fast -w stop; fi
 if [ ! -f "$data/PG_VERSION" ]; then
     mkdir -p "$data" && chown postgres "$data"
     as_postgres initdb -D "$data" -U postgres --auth-local=peer --auth-host=scram-sha-256 -E UTF8 >/dev/null

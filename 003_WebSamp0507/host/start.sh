@@ -11,6 +11,7 @@ if ! pgrep -f "fastcgi-mono-server4.exe.*tcp:127.0.0.1:9507" >/dev/null; then
     MONO_IOMAP=all setsid fastcgi-mono-server4 /applications=/:"$site" /socket=tcp:127.0.0.1:9507 \
         > $run/fastcgi.log 2>&1 < /dev/null &
 fi
+for i in $(seq 30); do (echo > /dev/tcp/127.0.0.1/9507) 2>/dev/null && break; sleep 1; done
 sed "s|@SITE@|$site|" "$here/nginx.conf" > $run/nginx.conf
 if [ -f $run/nginx.pid ] && kill -0 "$(cat $run/nginx.pid)" 2>/dev/null; then
     nginx -p $run/ -c $run/nginx.conf -s reload
