@@ -93,10 +93,12 @@ Public Class LoadTests
         Dim file = Csv("ISBN, Title, Authors, Price",
                        "Q-1, ""Hello, World"", O'Brien, 1200",
                        "Q-2, Empty,, ",
-                       "Q-3, Short")
+                       "Q-3, Short",
+                       """Q-4"", ""All quoted"", ""Ann""",
+                       "Q-5, ""Gap,, here"", Bob")
         UI.Run(AddressOf frmSamp0508.Main, Load("Titles", "設定完了"),
                ChooseFile(file), UI.Logon(UI.Password), UI.Answer("既存データを削除します。", DialogResult.Cancel))
-        Assert.Equal({"OLD|old|-|-", "Q-1|Hello,World|O'Brien|1200", "Q-2|Empty|-|-", "Q-3|Short|-|-"},
+        Assert.Equal({"OLD|old|-|-", "Q-1|Hello,World|O'Brien|1200", "Q-2|Empty|-|-", "Q-3|Short|-|-", "Q-4|All quoted|Ann|-", "Q-5|Gap,,here|Bob|-"},
                      UI.Sql("SELECT ISBN, Title, COALESCE(Authors, '-'), COALESCE(CAST(Price AS VARCHAR(10)), '-') FROM Titles ORDER BY ISBN"))
     End Sub
 

@@ -159,7 +159,8 @@ Public Class frmSamp0508
             frmDB = New frmSamp0401.frmSamp0401
             If frmDB.ShowDialog() = DialogResult.OK Then
                 '戻り値でデータベースへの接続状況を受け取る。
-                'データアクセス用共通コントロール（frmSamp0401)で接続されたコネクションを保存する。
+                'データアクセス用共通コントロール（frmSamp0401)で接続されたコネクションを保存する。前のコネクションは解放する。
+                If Not p_oraConn Is Nothing Then p_oraConn.Dispose()
                 p_oraConn = frmDB.p_oraConn
                 blnRtn = True
             End If
@@ -251,6 +252,9 @@ Public Class frmSamp0508
                         If Mid(Stre(i), 1, 1) <> """" Then
                             'なければそのまま値を取得
                             strVal = strVal & "'" & Stre(i) & "',"
+                        ElseIf Stre(i).Length > 1 And Stre(i).EndsWith("""") Then
+                            '同じ値の中で閉じていれば、ダブルコーテーションの内側を取得
+                            strVal = strVal & "'" & Mid(Stre(i), 2, Stre(i).Length - 2) & "',"
                         Else
                             'ダブルコーテーションが入っていればキーに関係なく値をカンマで繋げる
                             strVal = strVal & "'" & Mid(Stre(i), 2)
@@ -259,7 +263,7 @@ Public Class frmSamp0508
                                 i = i + 1
                                 Stre(i) = Stre(i).Trim.Replace("'", "''")
                                 'ダブルコーテーションで終わっているか判断
-                                If Mid(Stre(i), Stre(i).Length, 1) <> """" Then
+                                If Not Stre(i).EndsWith("""") Then
                                     strVal = strVal & "," & Stre(i)
                                 Else
                                     strVal = strVal & "," & Mid(Stre(i), 1, Stre(i).Length - 1)

@@ -29,9 +29,11 @@ Public Class frmSamp0401
             '
 
             p_oraConn = New OracleConnection()
-            p_oraConn.ConnectionString = "Data Source=" & sHost & ";" _
-                                       & "User ID=" & sUser & ";" _
-                                       & "Password=" & sPass
+            Dim oBuilder As New System.Data.Common.DbConnectionStringBuilder
+            oBuilder("Data Source") = sHost
+            oBuilder("User ID") = sUser
+            oBuilder("Password") = sPass
+            p_oraConn.ConnectionString = oBuilder.ConnectionString
             p_oraConn.Open()
 
             ' Setting DialogResult closes the modal dialog with OK. It is reached only after Open

@@ -56,6 +56,8 @@ Public Class [Global]
 
     Sub Session_End(ByVal sender As Object, ByVal e As EventArgs)
         ' セッションが終了したときに発生します。
+        ' セッションに保存したDB接続を解放する
+        If Not Session("p_oraConn") Is Nothing Then CType(Session("p_oraConn"), Oracle.DataAccess.Client.OracleConnection).Dispose()
 
     End Sub
 
