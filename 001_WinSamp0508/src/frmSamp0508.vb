@@ -213,15 +213,15 @@ Public Class frmSamp0508
             '１行目の項目名をＩＮＳＥＲＴ文に使用する
             strLine = LineInput(intFileH)
             'ＣＳＶの分割
-            Dim Stre() As String = Split(strLine, ",")
+            Dim strFields() As String = Split(strLine, ",")
             'サイズの取得
-            Dim Max_cnt As Integer = UBound(Stre) + 1
+            Dim Max_cnt As Integer = UBound(strFields) + 1
 
             strLine = ""
-            For i = LBound(Stre) To UBound(Stre) - 1
-                strLine = strLine & Stre(i).Trim & ","
+            For i = LBound(strFields) To UBound(strFields) - 1
+                strLine = strLine & strFields(i).Trim & ","
             Next
-            strLine = strLine & Stre(i).Trim
+            strLine = strLine & strFields(i).Trim
 
             '取得した項目名をテーブル名と併せてＩＮＳＥＲＴ文を生成する
             strInsertHead = "INSERT INTO " & m_strTableName & " (" & strLine & ") " & _
@@ -237,36 +237,36 @@ Public Class frmSamp0508
                 '値を退避
                 ix = 0
                 'csvをsplit
-                Stre = Split(strLine, ",")
+                strFields = Split(strLine, ",")
                 '参照キー初期化
-                i = LBound(Stre)
+                i = LBound(strFields)
                 'データを挿入する
                 strVal = ""
                 'セットされる分ループ
-                Do While i <= UBound(Stre)
+                Do While i <= UBound(strFields)
                     'データが入っている場合
-                    If Stre(i).Trim.Length > 0 Then
-                        Stre(i) = Stre(i).Trim.Replace("'", "''")
+                    If strFields(i).Trim.Length > 0 Then
+                        strFields(i) = strFields(i).Trim.Replace("'", "''")
 
                         '値がダブルコーテーションで始まっているか
-                        If Mid(Stre(i), 1, 1) <> """" Then
+                        If Mid(strFields(i), 1, 1) <> """" Then
                             'なければそのまま値を取得
-                            strVal = strVal & "'" & Stre(i) & "',"
-                        ElseIf Stre(i).Length > 1 And Stre(i).EndsWith("""") Then
+                            strVal = strVal & "'" & strFields(i) & "',"
+                        ElseIf strFields(i).Length > 1 And strFields(i).EndsWith("""") Then
                             '同じ値の中で閉じていれば、ダブルコーテーションの内側を取得
-                            strVal = strVal & "'" & Mid(Stre(i), 2, Stre(i).Length - 2) & "',"
+                            strVal = strVal & "'" & Mid(strFields(i), 2, strFields(i).Length - 2) & "',"
                         Else
                             'ダブルコーテーションが入っていればキーに関係なく値をカンマで繋げる
-                            strVal = strVal & "'" & Mid(Stre(i), 2)
+                            strVal = strVal & "'" & Mid(strFields(i), 2)
                             'データの終わりまでキーを進める
-                            Do While i <= UBound(Stre) - 1
+                            Do While i <= UBound(strFields) - 1
                                 i = i + 1
-                                Stre(i) = Stre(i).Trim.Replace("'", "''")
+                                strFields(i) = strFields(i).Trim.Replace("'", "''")
                                 'ダブルコーテーションで終わっているか判断
-                                If Not Stre(i).EndsWith("""") Then
-                                    strVal = strVal & "," & Stre(i)
+                                If Not strFields(i).EndsWith("""") Then
+                                    strVal = strVal & "," & strFields(i)
                                 Else
-                                    strVal = strVal & "," & Mid(Stre(i), 1, Stre(i).Length - 1)
+                                    strVal = strVal & "," & Mid(strFields(i), 1, strFields(i).Length - 1)
                                     Exit Do
                                 End If
                             Loop

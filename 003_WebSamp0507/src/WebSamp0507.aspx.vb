@@ -49,11 +49,11 @@ Public Class WebSamp0507
         '*******************************************************************************
 
         Try
-            Dim p_oraConn As New Oracle.DataAccess.Client.OracleConnection
+            Dim oraConn As New Oracle.DataAccess.Client.OracleConnection
 
-            p_oraConn.ConnectionString = "Data Source=dotnet.magazine;User id=scott;Password=<password>"
-            p_oraConn.Open()
-            Session("p_oraConn") = p_oraConn
+            oraConn.ConnectionString = "Data Source=dotnet.magazine;User id=scott;Password=<password>"
+            oraConn.Open()
+            Session("p_oraConn") = oraConn
 
         Catch ex As Exception
             lblMessage.Text = ex.Message
@@ -101,22 +101,22 @@ Public Class WebSamp0507
                 oraRst = oraCmd.ExecuteReader()
 
                 'ヘッダー行の設定
-                Dim nin_CNT As Integer
-                For nin_CNT = 0 To oraRst.FieldCount - 1
+                Dim intCol As Integer
+                For intCol = 0 To oraRst.FieldCount - 1
                     '列名
-                    tblResult.Columns.Add(oraRst.GetName(nin_CNT))
+                    tblResult.Columns.Add(oraRst.GetName(intCol))
                 Next
 
                 'データの設定
                 While oraRst.Read
                     '各列データ
-                    Dim lin_row As DataRow
-                    lin_row = tblResult.NewRow
+                    Dim rowResult As DataRow
+                    rowResult = tblResult.NewRow
                     '列データの取得
-                    For nin_CNT = 0 To oraRst.FieldCount - 1
-                        lin_row(nin_CNT) = oraRst(nin_CNT)
+                    For intCol = 0 To oraRst.FieldCount - 1
+                        rowResult(intCol) = oraRst(intCol)
                     Next
-                    tblResult.Rows.Add(lin_row)
+                    tblResult.Rows.Add(rowResult)
                 End While
 
                 '取得したデータをDataBinding

@@ -36,7 +36,6 @@ Public Class WebSamp0507a
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         '次の画面に遷移
         Dim strSQL As String = ""
-        Dim strTmp As String
         Dim lstParam As New List(Of String)
 
         'クエリーの作成
