@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Net.Http
 Imports System.Text.RegularExpressions
 
-' WebSamp0507 (book search) on its host, started by 003_WebSamp0507/host/start.sh: jobs B1-B5.
+' WebSamp0507 (book search) on its host, started by WebSamp0507/host/start.sh: jobs B1-B5.
 Public Class WebTests
 
     ' A browser with its own session on the site.

@@ -4,5 +4,5 @@
 set -e
 cd "$(dirname "$0")/.."
 dotnet build tests
-bash 003_WebSamp0507/host/start.sh
+bash WebSamp0507/host/start.sh
 MONO_IOMAP=all xvfb-run -a dotnet test tests --no-build

@@ -3,7 +3,7 @@
 # Build first (dotnet build tests). Safe to run twice.
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
-site=$(dirname "$here")/src
+site=$(dirname "$here")
 run=/tmp/websamp0507
 bash "$here/../../stubs/oracle-server.sh"
 mkdir -p $run
