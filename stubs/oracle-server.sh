@@ -26,6 +26,5 @@ if [ -z "$(psql_as_postgres -c "SELECT 1 FROM pg_database WHERE datname = 'dotne
     psql_as_postgres -c 'CREATE DATABASE "dotnet.magazine" OWNER scott'
 fi
 if [ -z "$(psql_as_postgres -d dotnet.magazine -c "SELECT to_regclass('titles')")" ]; then
-    as_postgres psql -h "$data" -p "$port" -U postgres -d dotnet.magazine \
-        -v ON_ERROR_STOP=1 -q -c 'SET ROLE scott' -f - < "$root/WebSamp0507/Titles.sql"
+    psql_as_postgres -d dotnet.magazine -c 'SET ROLE scott' -f - < "$root/WebSamp0507/Titles.sql"
 fi
